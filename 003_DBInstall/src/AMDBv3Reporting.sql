@@ -1,0 +1,5 @@
+-- The reporting database (AMDBv3REPORTING). DoUpdate widens the text columns to nvarchar(MAX).
+CREATE TABLE [_FILES] ([_ID] INTEGER PRIMARY KEY AUTOINCREMENT, [_FILENAME] nvarchar(255), [_PATH] nvarchar(255), [_TYPE] nvarchar(50));
+CREATE TABLE [_JOBS] ([_ID] INTEGER PRIMARY KEY AUTOINCREMENT, [_NAME] nvarchar(255), [_LASTIMPORT] datetime, [_EXISTS] bit);
+CREATE TABLE [_ACTIONS] ([_ID] INTEGER PRIMARY KEY AUTOINCREMENT, [_ACTIONID] bigint, [_FILEID] bigint, [_DATE] datetime);
+CREATE TABLE [_ACTIONTYPES] ([_ID] INTEGER PRIMARY KEY AUTOINCREMENT, [_DESCRIPTION] nvarchar(255));
