@@ -46,6 +46,8 @@ Public Class MainForm
         ' Setting Value raises ValueChanged. The stored text must parse as an integer from 1 to
         ' 3650, the designer's range, or loading throws. "30" is used when the value is missing.
         NumericUpDown1.Value = Integer.Parse(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTINGINFORETAIN", "30"))
+        Dim updater As New DoUpdate With {.Openedby = Me, .dbconstring = REPORTDBCONSTRING}
+        updater.Go()
         ' Must be set before Fill, or the adapter uses its built-in connection.
         Me._FILESTableAdapter.Connection.ConnectionString = REPORTDBCONSTRING
         Me._FILESTableAdapter.Fill(Me.AmdBv3ReportingDataSet._FILES)
