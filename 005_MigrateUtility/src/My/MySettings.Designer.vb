@@ -1,0 +1,35 @@
+Namespace My
+
+    <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(),  _
+     Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Partial Friend NotInheritable Class MySettings
+        Inherits Global.System.Configuration.ApplicationSettingsBase
+
+        Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()),MySettings)
+
+        Public Shared ReadOnly Property [Default]() As MySettings
+            Get
+                Return defaultInstance
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3;Integrated Security=True")>  _
+        Public ReadOnly Property AMDBv3ConnectionString() As String
+            Get
+                Return CType(Me("AMDBv3ConnectionString"),String)
+            End Get
+        End Property
+    End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module MySettingsProperty
+
+        Friend ReadOnly Property Settings() As Global.MigrateUtility.My.MySettings
+            Get
+                Return Global.MigrateUtility.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
