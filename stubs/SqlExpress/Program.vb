@@ -16,7 +16,8 @@ Module Program
         Dim listener As New TcpListener(IPAddress.Loopback, If(args.Length > 1, Integer.Parse(args(1)), 0))
         listener.Start()
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-        Dim browser As New Thread(Sub() Browse(port)) With {.IsBackground = True}
+        Dim udp As New UdpClient(New IPEndPoint(IPAddress.Loopback, 1434))
+        Dim browser As New Thread(Sub() Browse(udp, port)) With {.IsBackground = True}
         browser.Start()
         Console.WriteLine("SQLEXPRESS stand-in listening on 127.0.0.1:" & port)
         Do
@@ -29,8 +30,7 @@ Module Program
     ''' <summary>
     ''' The SQL Browser part: 0x04 + instance name in, 0x05 + length + "...;tcp;PORT;;" out.
     ''' </summary>
-    Private Sub Browse(port As Integer)
-        Dim udp As New UdpClient(New IPEndPoint(IPAddress.Loopback, 1434))
+    Private Sub Browse(udp As UdpClient, port As Integer)
         Do
             Dim remote As New IPEndPoint(IPAddress.Any, 0)
             Dim request As Byte() = udp.Receive(remote)

@@ -109,7 +109,7 @@ Public Class SqlEngine
                 Case "DELETE" : Return New SqlResult With {.Count = Command(db, sql, parameters).ExecuteNonQuery(), .Command = &HC4}
                 Case "UPDATE" : Return New SqlResult With {.Count = Command(db, sql, parameters).ExecuteNonQuery(), .Command = &HC5}
                 Case "ALTER" : AlterColumn(sql)
-                Case "SP_ATTACH_DB" : Attach(sql)
+                Case "SP_ATTACH_DB" : Attach(sql, parameters)
                 Case "CREATE" : CreateLogin(sql)
                 Case "SP_ADDSRVROLEMEMBER" : AddRoleMember(sql)
                 Case Else : Throw New SqlError(156, 15, "Incorrect syntax near '" & word & "'. This stand-in runs only the statements the programs send.")
@@ -212,12 +212,12 @@ Public Class SqlEngine
 
     ''' <summary>
     ''' EXEC sp_attach_db @dbname = N'name', @filename1 = N'file.mdf', ...: records the file under
-    ''' the name in the master store.
+    ''' the name in the master store. A value may also be a parameter (@dbname = @name).
     ''' </summary>
-    Private Sub Attach(sql As String)
+    Private Sub Attach(sql As String, parameters As Dictionary(Of String, Object))
         Dim arguments As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-        For Each argument As Match In Regex.Matches(sql, "@(\w+)\s*=\s*" & Quoted)
-            arguments(argument.Groups(1).Value) = argument.Groups(2).Value.Replace("''", "'")
+        For Each argument As Match In Regex.Matches(sql, "@(\w+)\s*=\s*(?:" & Quoted & "|(@\w+))")
+            arguments(argument.Groups(1).Value) = If(argument.Groups(3).Success, CStr(parameters(argument.Groups(3).Value)), argument.Groups(2).Value.Replace("''", "'"))
         Next
         If Not arguments.ContainsKey("dbname") OrElse Not arguments.ContainsKey("filename1") Then Throw New SqlError(201, 16, "Procedure or function 'sp_attach_db' expects parameters '@dbname' and '@filename1', which were not supplied.")
         Dim file As String = LocalPath(arguments("filename1"))

@@ -1,0 +1,18 @@
+#!/usr/bin/env bash
+# The test command: builds the solution, starts Xvfb on a display of its own and the stand-ins in
+# stubs/ (on a fresh data folder), runs dotnet test on the solution, then stops what it started.
+set -u
+top=$(cd "$(dirname "$0")/.." && pwd)
+export MONO_IOMAP=all
+export SQLEXPRESS_DATA=$(mktemp -d)
+export INSTLOC=$(mktemp -d)
+display=:$((200 + RANDOM % 500))
+Xvfb "$display" -screen 0 1280x1024x24 >/dev/null 2>&1 &
+xvfb=$!
+export DISPLAY=$display
+stop() { bash "$top/stubs/stop.sh"; kill "$xvfb" 2>/dev/null; }
+trap stop EXIT
+dotnet build "$top/Archiving.slnx" -nologo -v q || exit 1
+bash "$top/stubs/stop.sh"
+bash "$top/stubs/start.sh" || exit 1
+dotnet test "$top/Archiving.slnx" --no-build -nologo "$@"
