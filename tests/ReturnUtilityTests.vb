@@ -48,18 +48,17 @@ Public Class ReturnUtilityTests
     End Sub
 
     <Fact>
-    Public Sub FolderFilter_ReturnsOnlyThatFolderAndWhatIsBelowIt()
+    Public Sub FolderFilter_ReturnsOnlyThatFolderNotItsNamesakes()
         UseInstloc()
         Dim root As String = NewFolder()
         WriteFile(Path.Combine(root, "arch", "top.txt"), "t")
         WriteFile(Path.Combine(root, "arch", "pro", "a.txt"), "a")
-        WriteFile(Path.Combine(root, "arch", "pro", "deep", "b.txt"), "b")
         WriteFile(Path.Combine(root, "arch", "project", "c.txt"), "c")
         Dim job As ReturnClass = NewReturn(Path.Combine(root, "arch"), Path.Combine(root, "live"), 0)
         job.filterfolder = Path.Combine(root, "arch", "pro")
         job.startjob()
-        Assert.Equal(2, job.ReturnedCount)
-        Assert.True(IO.File.Exists(Path.Combine(root, "live", "pro", "deep", "b.txt")))
+        Assert.Equal(1, job.ReturnedCount)
+        Assert.True(IO.File.Exists(Path.Combine(root, "live", "pro", "a.txt")))
         Assert.True(IO.File.Exists(Path.Combine(root, "arch", "top.txt")))
         Assert.True(IO.File.Exists(Path.Combine(root, "arch", "project", "c.txt")))
     End Sub

@@ -204,7 +204,7 @@ Public Class Shortcut_Create
         End Try
         TreeArr = Nothing
         tempstr = Nothing
-        Return False
+        Return System.IO.Directory.Exists(Dest)
     End Function
 
 End Class

@@ -209,7 +209,7 @@ Public Class Shortcut_CreateL
         End Try
         TreeArr = Nothing
         tempstr = Nothing
-        Return False
+        Return System.IO.Directory.Exists(Dest)
     End Function
 
 End Class
