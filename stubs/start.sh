@@ -44,12 +44,9 @@ mkdir -p "$instloc/Logs"
 key=/etc/mono/registry/LocalMachine/software/lansavik/amv3
 mkdir -p "$key"
 if [ ! -e "$key/values.xml" ]; then
-  echo "<values><value name=\"INSTLOC\" type=\"string\">$instloc</value></values>" > "$key/values.xml"
-elif grep -q 'name="INSTLOC"' "$key/values.xml"; then
-  sed -i "s|<value name=\"INSTLOC\" type=\"string\">[^<]*</value>|<value name=\"INSTLOC\" type=\"string\">$instloc</value>|" "$key/values.xml"
-else
-  sed -i "s|</values>|<value name=\"INSTLOC\" type=\"string\">$instloc</value></values>|" "$key/values.xml"
+  echo "<values></values>" > "$key/values.xml"
 fi
+INSTLOC="$instloc" perl -0pi -e 's{\s*<value name="INSTLOC"\s[^>]*>[^<]*</value>}{}; s{</values>}{<value name="INSTLOC" type="string">$ENV{INSTLOC}</value></values>}' "$key/values.xml"
 
 # The server, in the background.
 exe="$here/SqlExpress/bin/Debug/net48/SqlExpress.exe"

@@ -10,7 +10,15 @@ display=:$((200 + RANDOM % 500))
 Xvfb "$display" -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xvfb=$!
 export DISPLAY=$display
-stop() { bash "$top/stubs/stop.sh"; kill "$xvfb" 2>/dev/null; }
+# The tests write the programs' registry values: they are put back as they were at the end.
+registry=/etc/mono/registry/LocalMachine/software/lansavik/amv3
+saved=$(mktemp -d)
+[ -e "$registry/values.xml" ] && cp "$registry/values.xml" "$saved/"
+stop() {
+  bash "$top/stubs/stop.sh"
+  kill "$xvfb" 2>/dev/null
+  if [ -e "$saved/values.xml" ]; then cp "$saved/values.xml" "$registry/"; else rm -f "$registry/values.xml"; fi
+}
 trap stop EXIT
 dotnet build "$top/Archiving.slnx" -nologo -v q || exit 1
 bash "$top/stubs/stop.sh"
