@@ -35,7 +35,8 @@ fi
 kadmin.local -q "addprinc -pw standin $user" >/dev/null 2>&1 || true
 kadmin.local -q "addprinc -randkey MSSQLSvc/localhost:sqlexpress" >/dev/null 2>&1 || true
 pgrep -x krb5kdc >/dev/null || krb5kdc
-echo standin | kinit "$user" >/dev/null
+for _ in $(seq 40); do echo standin | kinit "$user" >/dev/null 2>&1 && break; sleep 0.25; done
+klist -s
 
 # The install folder and the registry value the programs read.
 mkdir -p "$instloc/Logs"
