@@ -306,10 +306,9 @@ Public Class TdsSession
                 Case SqlKind.Float : Put(&H6D, 8)
                 Case Else
                     Put(&HE7, &HFF, &HFF)
-                    reply.Write(Collation, 0, 5)
+                    Put(Collation)
             End Select
-            Dim name As Byte() = BVarChar(result.Names(i))
-            reply.Write(name, 0, name.Length)
+            Put(BVarChar(result.Names(i)))
         Next
         For Each row In result.Rows
             Put(&HD1)
@@ -336,13 +335,13 @@ Public Class TdsSession
                         End If
                     Case Else
                         If isNull Then
-                            reply.Write(BitConverter.GetBytes(ULong.MaxValue), 0, 8)
+                            Put(BitConverter.GetBytes(ULong.MaxValue))
                         Else
                             Dim data As Byte() = Encoding.Unicode.GetBytes(CStr(value))
-                            reply.Write(BitConverter.GetBytes(CLng(data.Length)), 0, 8)
+                            Put(BitConverter.GetBytes(CLng(data.Length)))
                             If data.Length > 0 Then
-                                reply.Write(BitConverter.GetBytes(data.Length), 0, 4)
-                                reply.Write(data, 0, data.Length)
+                                Put(BitConverter.GetBytes(data.Length))
+                                Put(data)
                             End If
                             Put(0, 0, 0, 0)
                         End If
@@ -356,7 +355,7 @@ Public Class TdsSession
             Put(0)
         Else
             Put(CByte(data.Length))
-            reply.Write(data, 0, data.Length)
+            Put(data)
         End If
     End Sub
 
@@ -381,12 +380,12 @@ Public Class TdsSession
 
     Private Sub Done(token As Byte, status As Integer, command As Integer, count As Long)
         Put(token, CByte(status And 255), CByte(status >> 8), CByte(command And 255), CByte(command >> 8))
-        reply.Write(BitConverter.GetBytes(count), 0, 8)
+        Put(BitConverter.GetBytes(count))
     End Sub
 
     Private Sub Token(type As Byte, body As Byte())
         Put(type, CByte(body.Length And 255), CByte(body.Length >> 8))
-        reply.Write(body, 0, body.Length)
+        Put(body)
     End Sub
 
     Private Sub Put(ParamArray data As Byte())
