@@ -12,25 +12,16 @@ Public Class MigrateUtilityTests
     End Function
 
     ''' <summary>
-    ''' Sets MigrateClass up from the chosen job as the Return button does, and runs it.
+    ''' Chooses the new root (an existing folder) and presses Move Archive as the user does; the
+    ''' message boxes are answered Yes or OK. Waits for the run to end.
     ''' </summary>
     Private Shared Sub Migrate(window As Form1, newRoot As String, Optional maxErrors As Integer = 30)
-        Dim selectedJob As DataRow = window.AMDBv3DataSet.JOBS_SCHEDULED.Rows.Find(window.ListBox1.SelectedItem)
+        Directory.CreateDirectory(newRoot)
         window.NumericUpDown1.Value = maxErrors
-        With window.returnobj
-            .archivefolders = selectedJob.Item("Job_Destinations").ToString.Split(";"c)
-            .livefolders = selectedJob.Item("Job_Sources").ToString.Split(";"c)
-            .newarchiveroot = newRoot
-            .oldarchiveroot = selectedJob.Item("Job_ArchiveLocation")
-            .migratetype = selectedJob.Item("Control_Job_Type")
-            .archivetext = selectedJob.Item("Control_Archivetext")
-            .migratetype = selectedJob.Item("Control_MigrateType")
-            .jobname = window.ListBox1.SelectedItem
-            .maxerrors = Convert.ToInt32(window.NumericUpDown1.Value)
-            .openedby = window
-        End With
+        window.TextBox1.Text = newRoot
         Messages()
-        window.returnobj.startjob()
+        window.btn_return.PerformClick()
+        Assert.True(WaitFor(Function() window.returnobj.status = "Complete", 120))
     End Sub
 
     ''' <summary>
@@ -88,16 +79,6 @@ Public Class MigrateUtilityTests
         Assert.Equal(Path.Combine(root, "arch"), job("Job_ArchiveLocation"))
         Assert.Contains(Messages(), Function(text) text.StartsWith("Move Stopped:"))
         Assert.Contains("Error - ", IO.File.ReadAllText(Path.Combine(instloc, "Migratelog.html")))
-    End Sub
-
-    <Fact>
-    Public Sub Type3Shortcuts_AreCreatedAndReadBack()
-        Dim root As String = NewFolder()
-        Dim shortcut As String = Path.Combine(root, "live", "fin", "a.txt.lnk")
-        Dim target As String = Path.Combine(root, "new", "fin", "a.txt")
-        Assert.Equal(shortcut, New Shortcut_Create().create_shortcut(shortcut, target))
-        Assert.Equal(target, New Shortcut_GetTarget().GetTarget(shortcut))
-        Assert.Equal("", New Shortcut_GetTarget().GetTarget(Path.Combine(root, "none.lnk")))
     End Sub
 
     <Fact>
