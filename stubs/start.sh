@@ -34,7 +34,8 @@ if [ ! -e /var/lib/krb5kdc/principal ]; then
 fi
 kadmin.local -q "addprinc -pw standin $user" >/dev/null 2>&1 || true
 kadmin.local -q "addprinc -randkey MSSQLSvc/localhost:sqlexpress" >/dev/null 2>&1 || true
-pgrep -x krb5kdc >/dev/null || krb5kdc
+mkdir -p "$data"
+pgrep -x krb5kdc >/dev/null || krb5kdc -P "$data/krb5kdc.pid"
 for _ in $(seq 40); do echo standin | kinit "$user" >/dev/null 2>&1 && break; sleep 0.25; done
 klist -s
 
@@ -52,7 +53,6 @@ INSTLOC="$instloc" perl -0pi -e 's{\s*<value name="INSTLOC"\s[^>]*>[^<]*</value>
 # The server, in the background.
 exe="$here/SqlExpress/bin/Debug/net48/SqlExpress.exe"
 [ -e "$exe" ] || dotnet build "$here/SqlExpress/SqlExpress.vbproj" -nologo -v q >/dev/null
-mkdir -p "$data"
 if [ -e "$data/server.pid" ] && kill -0 "$(cat "$data/server.pid")" 2>/dev/null; then
   exit 0
 fi

@@ -71,17 +71,22 @@ Public Class PermissionResetTests
     End Sub
 
     <Fact>
-    Public Sub StartRun_PicksLongPathFunctionsOnlyForTheExactServiceSwitches()
+    Public Sub Stop_EndsTheRunAtTheNextItemAndLogsOnlyWhatWasFound()
         Dim instloc As String = UseInstloc()
-        Dim config As String = Path.Combine(instloc, "ArchiverFS Service.exe.config")
-        Dim log As String = WriteLog()
-        For Each switches In {"Switch.System.IO.UseLegacyPathHandling=false;Switch.System.IO.BlockLongPaths=false", "Switch.System.IO.BlockLongPaths=false;Switch.System.IO.UseLegacyPathHandling=false"}
-            File.WriteAllText(config, "<configuration><runtime><AppContextSwitchOverrides value=""" & switches & """ /></runtime></configuration>")
-            Dim worker As New Worker With {.LogFile = log}
-            worker.StartRun()
-            Assert.Equal(switches.StartsWith("Switch.System.IO.UseLegacy"), TypeOf worker.IOUtilityObj Is IOFunctionsL)
-            Assert.Equal(If(switches.StartsWith("Switch.System.IO.UseLegacy"), 30000, 250), worker.MaxPathlength)
-        Next
+        Dim log As String = WriteLog(Enumerable.Range(0, 20000).Select(Function(i) String.Format(FoldersLine, "\\srv\data\f" & i)).ToArray())
+        Using window As New Form1
+            window.Show()
+            window.txtbx_logfile.Text = log
+            window.btn_start.PerformClick()
+            Messages()
+            window.btn_stop.PerformClick()
+            Assert.Contains(Messages(), Function(text) text.StartsWith("Stop command issued"))
+            Assert.True(WaitFor(Function() window.WorkObj Is Nothing))
+            Assert.InRange(CInt(window.lbl_FoundCount.Text), 0, 19999)
+            Assert.True(window.btn_start.Enabled)
+            Dim results As String = Path.Combine(instloc, "Logs", "PermissionReset")
+            Assert.Equal(CInt(window.lbl_FoundCount.Text), Directory.GetFiles(results).Sum(Function(result) File.ReadAllLines(result).Length))
+        End Using
     End Sub
 
     <Fact>

@@ -3,6 +3,8 @@
 # stubs/ (on a fresh data folder), runs dotnet test on the solution, then stops what it started.
 set -u
 top=$(cd "$(dirname "$0")/.." && pwd)
+# A stand-in started as the README says holds the server's ports: it is stopped first.
+bash "$top/stubs/stop.sh"
 export MONO_IOMAP=all
 export SQLEXPRESS_DATA=$(mktemp -d)
 export INSTLOC=$(mktemp -d)
@@ -21,6 +23,5 @@ stop() {
 }
 trap stop EXIT
 dotnet build "$top/Archiving.slnx" -nologo -v q || exit 1
-bash "$top/stubs/stop.sh"
 bash "$top/stubs/start.sh" || exit 1
 dotnet test "$top/Archiving.slnx" --no-build -nologo "$@"

@@ -17,6 +17,9 @@ Partial Class Form1
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
@@ -36,32 +39,90 @@ Partial Class Form1
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.SuspendLayout()
+        '
+        'Label5
+        '
         resources.ApplyResources(Me.Label5, "Label5")
         Me.Label5.Name = "Label5"
+        Me.Label5.TabIndex = 0
+        '
+        'ListBox1
+        '
         resources.ApplyResources(Me.ListBox1, "ListBox1")
         Me.ListBox1.Name = "ListBox1"
+        Me.ListBox1.TabIndex = 1
+        '
+        'Label6
+        '
         resources.ApplyResources(Me.Label6, "Label6")
         Me.Label6.Name = "Label6"
+        Me.Label6.TabIndex = 2
+        '
+        'TextBox1
+        '
         resources.ApplyResources(Me.TextBox1, "TextBox1")
         Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.TabIndex = 3
+        '
+        'btn_browse
+        '
         resources.ApplyResources(Me.btn_browse, "btn_browse")
         Me.btn_browse.Name = "btn_browse"
+        Me.btn_browse.TabIndex = 4
+        Me.btn_browse.UseVisualStyleBackColor = True
+        '
+        'CheckBox1
+        '
         resources.ApplyResources(Me.CheckBox1, "CheckBox1")
         Me.CheckBox1.Name = "CheckBox1"
+        Me.CheckBox1.TabIndex = 5
+        Me.CheckBox1.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
         resources.ApplyResources(Me.Label1, "Label1")
         Me.Label1.Name = "Label1"
+        Me.Label1.TabIndex = 6
+        '
+        'lbl_status
+        '
         resources.ApplyResources(Me.lbl_status, "lbl_status")
         Me.lbl_status.Name = "lbl_status"
+        Me.lbl_status.TabIndex = 7
+        '
+        'Label3
+        '
         resources.ApplyResources(Me.Label3, "Label3")
         Me.Label3.Name = "Label3"
+        Me.Label3.TabIndex = 8
+        '
+        'lbl_currentitem
+        '
         resources.ApplyResources(Me.lbl_currentitem, "lbl_currentitem")
         Me.lbl_currentitem.AutoEllipsis = True
         Me.lbl_currentitem.Name = "lbl_currentitem"
+        Me.lbl_currentitem.TabIndex = 9
+        '
+        'btn_return
+        '
         resources.ApplyResources(Me.btn_return, "btn_return")
         Me.btn_return.Name = "btn_return"
+        Me.btn_return.TabIndex = 10
+        Me.btn_return.UseVisualStyleBackColor = True
+        '
+        'btn_close
+        '
         resources.ApplyResources(Me.btn_close, "btn_close")
         Me.btn_close.Name = "btn_close"
+        Me.btn_close.TabIndex = 11
+        Me.btn_close.UseVisualStyleBackColor = True
+        '
+        'Timer1
+        '
         Me.Timer1.Interval = 1000
+        '
+        'Form1
+        '
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.Label5)
@@ -82,6 +143,7 @@ Partial Class Form1
         Me.PerformLayout()
 
     End Sub
+
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     Friend WithEvents Label6 As System.Windows.Forms.Label

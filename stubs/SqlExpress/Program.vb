@@ -222,23 +222,17 @@ Public Class TdsSession
         Dim type As Byte = message(position)
         position += 1
         Select Case type
-            Case &H26, &H68, &H6F, &H6D
+            Case &H26, &H68, &H6F
                 Dim length As Integer = message(position + 1)
                 position += 2
                 If length = 0 Then Return DBNull.Value
                 Dim at As Integer = position
                 position += length
                 If type = &H68 Then Return message(at) <> 0
-                If type = &H6D Then Return If(length = 4, CDbl(BitConverter.ToSingle(message, at)), BitConverter.ToDouble(message, at))
-                If type = &H6F AndAlso length = 4 Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(message, at)).AddMinutes(BitConverter.ToUInt16(message, at + 2))
                 If type = &H6F Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(message, at)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(message, at + 4) / 0.3))
-                Select Case length
-                    Case 1 : Return CInt(message(at))
-                    Case 2 : Return CInt(BitConverter.ToInt16(message, at))
-                    Case 4 : Return BitConverter.ToInt32(message, at)
-                    Case Else : Return BitConverter.ToInt64(message, at)
-                End Select
-            Case &HE7, &HEF, &HA7, &HAF
+                If length = 4 Then Return BitConverter.ToInt32(message, at)
+                Return BitConverter.ToInt64(message, at)
+            Case &HE7
                 Dim maxLength As Integer = BitConverter.ToUInt16(message, position)
                 position += 7
                 Dim data As New MemoryStream
@@ -263,7 +257,7 @@ Public Class TdsSession
                     data.Write(message, position, length)
                     position += length
                 End If
-                Return If(type = &HE7 OrElse type = &HEF, Encoding.Unicode, Encoding.Default).GetString(data.ToArray())
+                Return Encoding.Unicode.GetString(data.ToArray())
             Case Else
                 Throw New SqlError(8016, 16, "Parameter type 0x" & Hex(type) & " is not supported by this stand-in.")
         End Select
@@ -303,7 +297,6 @@ Public Class TdsSession
                 Case SqlKind.BigInt : Put(&H26, 8)
                 Case SqlKind.Bit : Put(&H68, 1)
                 Case SqlKind.DateTime : Put(&H6F, 8)
-                Case SqlKind.Float : Put(&H6D, 8)
                 Case Else
                     Put(&HE7, &HFF, &HFF)
                     Put(Collation)
@@ -319,7 +312,6 @@ Public Class TdsSession
                     Case SqlKind.Int : PutValue(If(isNull, Nothing, BitConverter.GetBytes(CInt(value))))
                     Case SqlKind.BigInt : PutValue(If(isNull, Nothing, BitConverter.GetBytes(CLng(value))))
                     Case SqlKind.Bit : PutValue(If(isNull, Nothing, New Byte() {CByte(If(CBool(value), 1, 0))}))
-                    Case SqlKind.Float : PutValue(If(isNull, Nothing, BitConverter.GetBytes(CDbl(value))))
                     Case SqlKind.DateTime
                         If isNull Then
                             PutValue(Nothing)

@@ -24,7 +24,6 @@ Public Enum SqlKind
     BigInt
     Bit
     DateTime
-    Float
 End Enum
 
 ''' <summary>
@@ -163,12 +162,10 @@ Public Class SqlEngine
     Private Shared Function KindOf(declared As String, sample As Object) As SqlKind
         If declared.StartsWith("bigint") OrElse declared.StartsWith("integer") Then Return SqlKind.BigInt
         If declared.Contains("int") Then Return SqlKind.Int
-        If declared.StartsWith("bit") OrElse declared.StartsWith("bool") Then Return SqlKind.Bit
+        If declared.StartsWith("bit") Then Return SqlKind.Bit
         If declared.Contains("date") OrElse declared.Contains("time") Then Return SqlKind.DateTime
-        If declared.StartsWith("real") OrElse declared.StartsWith("float") OrElse declared.StartsWith("double") Then Return SqlKind.Float
         If declared <> "" Then Return SqlKind.NVarChar
         If TypeOf sample Is Long OrElse TypeOf sample Is Integer Then Return SqlKind.BigInt
-        If TypeOf sample Is Double Then Return SqlKind.Float
         Return SqlKind.NVarChar
     End Function
 
@@ -177,7 +174,6 @@ Public Class SqlEngine
             Case SqlKind.Int : Return System.Convert.ToInt32(value)
             Case SqlKind.BigInt : Return System.Convert.ToInt64(value)
             Case SqlKind.Bit : Return System.Convert.ToInt64(value) <> 0
-            Case SqlKind.Float : Return System.Convert.ToDouble(value)
             Case SqlKind.DateTime : Return If(TypeOf value Is Date, value, Date.Parse(CStr(value), CultureInfo.InvariantCulture))
             Case Else : Return If(TypeOf value Is Byte(), Text.Encoding.UTF8.GetString(CType(value, Byte())), System.Convert.ToString(value, CultureInfo.InvariantCulture))
         End Select

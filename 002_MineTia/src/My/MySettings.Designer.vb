@@ -23,13 +23,4 @@ Namespace My
         End Property
     End Class
 
-    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
-    Friend Module MySettingsProperty
-
-        Friend ReadOnly Property Settings() As Global.MineTia.My.MySettings
-            Get
-                Return Global.MineTia.My.MySettings.Default
-            End Get
-        End Property
-    End Module
 End Namespace
