@@ -30,7 +30,10 @@ Public Class DBInstallTests
         Assert.Equal(0, Query(Job, "SELECT Job_Name FROM JOBS_SCHEDULED").Rows.Count)
         Assert.Equal(0, Query(Reporting, "SELECT _ID FROM _FILES").Rows.Count)
         Dim logins = Query(Master, "SELECT name FROM logins WHERE sysadmin = @p0", 1).Rows.Cast(Of DataRow).Select(Function(row) CStr(row("name")))
-        Assert.Equal({"BUILTIN\Administrators", "BUILTIN\Users", "NT AUTHORITY\Authenticated Users"}, logins.OrderBy(Function(name) name))
+        Assert.Equal({"BUILTIN\Administrators"}, logins)
+        ' The Users groups own the job database and have no server role.
+        Dim owners = Query(Master, "SELECT name FROM members WHERE db = @p0 AND role = @p1", "AMDBv3", "db_owner").Rows.Cast(Of DataRow).Select(Function(row) CStr(row("name")))
+        Assert.Equal({"BUILTIN\Users", "NT AUTHORITY\Authenticated Users"}, owners.OrderBy(Function(name) name))
 
         ' A second run finds both databases connecting and attaches nothing, so no error is shown.
         RunInstall()

@@ -50,11 +50,12 @@ Public Class MigrateUtilityTests
 
     <Fact>
     Public Sub Migrate_MovesTheArchiveUnderTheNewRootAndUpdatesTheJob()
-        UseInstloc()
+        WriteFile(Path.Combine(UseInstloc(), "MigrateUtility.exe.config"), LongPathConfig)
         Dim root As String = NewFolder()
         Dim jobs As String = JobWithArchive(root, 0)
         Using window As Form1 = OpenJobs(jobs)
             Migrate(window, Path.Combine(root, "new"))
+            Assert.IsType(Of IOFunctionsL)(window.returnobj.IOUtilityObj)
         End Using
         Assert.Equal("a", IO.File.ReadAllText(Path.Combine(root, "new", "fin", "a.txt")))
         Assert.Equal("b", IO.File.ReadAllText(Path.Combine(root, "new", "fin", "sub", "b.txt")))
@@ -79,6 +80,16 @@ Public Class MigrateUtilityTests
         Assert.Equal(Path.Combine(root, "arch"), job("Job_ArchiveLocation"))
         Assert.Contains(Messages(), Function(text) text.StartsWith("Move Stopped:"))
         Assert.Contains("Error - ", IO.File.ReadAllText(Path.Combine(instloc, "Migratelog.html")))
+    End Sub
+
+    <Fact>
+    Public Sub Shortcut_InAFolderNotYetThere_IsSavedAndItsPathReturned()
+        Dim root As String = NewFolder()
+        For Each creator As Shortcut_Create In {New Shortcut_Create, New Shortcut_CreateL}
+            Dim link As String = Path.Combine(root, creator.GetType().Name, "sub", "a.txt.lnk")
+            Assert.Equal(link, creator.create_shortcut(link, Path.Combine(root, "a.txt")))
+            Assert.True(IO.File.Exists(link))
+        Next
     End Sub
 
     <Fact>

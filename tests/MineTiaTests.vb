@@ -37,6 +37,19 @@ Public Class MineTiaTests
     End Sub
 
     <Fact>
+    Public Sub Open_UnderTaiwanChinese_TellsTheUserInTraditionalScript()
+        Dim file As String = Nothing
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("zh-TW")
+        Try
+            OpenReporting(AttachNew("AMDBv3Reporting", file)).Dispose()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Contains(Messages(), Function(text) text.StartsWith("報告: 尚無報告資料"))
+    End Sub
+
+    <Fact>
     Public Sub Retention_IsStoredWhenChangedButNotWhileLoading()
         Dim file As String = Nothing
         Using window As MainForm = OpenReporting(AttachNew("AMDBv3Reporting", file))

@@ -28,12 +28,14 @@ Public Class ReturnUtilityTests
         WriteFile(Path.Combine(live, "same.txt"), "same")
         IO.File.SetLastWriteTime(Path.Combine(live, "same.txt"), IO.File.GetLastWriteTime(Path.Combine(archive, "same.txt")))
         WriteFile(Path.Combine(archive, "sub", "b.txt"), "b")
+        WriteFile(Path.Combine(instloc, "MigrateUtility.exe.config"), LongPathConfig)
 
         Using window As New Form1
             window.Show()
             Assert.Equal({"Finance"}, window.ListBox1.Items.Cast(Of Object))
             window.btn_return.PerformClick()
             Assert.True(WaitFor(Function() window.returnobj.status = "Complete"))
+            Assert.IsType(Of IOFunctionsL)(window.returnobj.IOUtilityObj)
             Assert.True(WaitFor(Function() window.lbl_status.Text = "Complete" AndAlso window.btn_return.Enabled))
         End Using
 

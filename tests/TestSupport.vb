@@ -14,6 +14,10 @@ Imports Mono.Data.Sqlite
 Friend Module TestSupport
     Public Const Key As String = "HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3"
     Public Const Master As String = "Data Source=.\SQLEXPRESS;Database=master;Integrated Security=True"
+    ''' <summary>
+    ''' The programs' config with both long-path switches, as 004 and 005 read it from the install folder.
+    ''' </summary>
+    Public Const LongPathConfig As String = "<configuration><runtime><AppContextSwitchOverrides value=""Switch.System.IO.UseLegacyPathHandling=false;Switch.System.IO.BlockLongPaths=false"" /></runtime></configuration>"
     Private ReadOnly shown As New List(Of String)
 
     Sub New()

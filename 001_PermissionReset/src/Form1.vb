@@ -9,8 +9,8 @@ Public Class Form1
     Public WorkObj As Worker
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' The third argument is used when the INSTLOC value is absent.
-        InstLoc = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS").ToString
+        ' The default is used when the INSTLOC value or its key is absent.
+        InstLoc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS").ToString
         LogDirectory = InstLoc & "\Logs\PermissionReset"
     End Sub
 

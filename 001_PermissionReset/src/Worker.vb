@@ -43,7 +43,7 @@ Public Class Worker
     ''' </summary>
     Public Sub StartRun()
         ' Start the thread running.
-        instloc = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS").ToString()
+        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS").ToString()
         ' Must follow the registry read, because the config path is built from instloc.
         CheckLongPathEnabled()
 
@@ -359,7 +359,9 @@ Public Class Worker
 
                             resobj.Ownership_ChangeAttempted = True
 
-                            dirsec = IOUtilityObj.GetDirectoryInfo(resobj.Path).GetAccessControl()
+                            ' Only the owner is written from a new descriptor, since the item's own
+                            ' cannot be read here; it is read once the owner is set.
+                            dirsec = New DirectorySecurity()
 
                             'ADD YOURSELF AS OWNER
                             dirsec.SetOwner(System.Security.Principal.WindowsIdentity.GetCurrent().User)
@@ -367,6 +369,7 @@ Public Class Worker
                             ' The owner is written before the rules because an owner can change
                             ' the DACL even when no rule grants that right.
                             IOUtilityObj.SetDirectoryAccessControl(resobj.Path, dirsec)
+                            dirsec = IOUtilityObj.GetDirectoryInfo(resobj.Path).GetAccessControl()
 
                             'Full control
                             dirsec.AddAccessRule(New FileSystemAccessRule(User, FileSystemRights.FullControl, InheritanceFlags.ObjectInherit, PropagationFlags.None, AccessControlType.Allow))
@@ -388,12 +391,13 @@ Public Class Worker
 
                             resobj.Ownership_ChangeAttempted = True
 
-                            filesec = IOUtilityObj.GetFileInfo(resobj.Path).GetAccessControl()
+                            filesec = New FileSecurity()
 
                             'ADD YOURSELF AS OWNER
                             filesec.SetOwner(System.Security.Principal.WindowsIdentity.GetCurrent().User)
 
                             IOUtilityObj.SetFileAccessControl(resobj.Path, filesec)
+                            filesec = IOUtilityObj.GetFileInfo(resobj.Path).GetAccessControl()
 
                             'Full control
                             filesec.AddAccessRule(New FileSystemAccessRule(User, FileSystemRights.FullControl, AccessControlType.Allow))

@@ -40,6 +40,7 @@ Public Class DoUpdate
 
         Catch ex As Exception
             ert = ex
+            sqlConnection1.Close()
         End Try
 
         Return ert

@@ -23,16 +23,16 @@ Public Class MainForm
             resmgr = New ResourceManager("MineTia.Resource_zh-Hans", _
                     System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf currentculture.Equals("zh-TW") Then
-            resmgr = New ResourceManager("MineTia.Resource_zh-Hans", _
+            resmgr = New ResourceManager("MineTia.Resource_zh-Hant", _
                     System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf currentculture.Equals("zh-ST") Then
-            resmgr = New ResourceManager("MineTia.Resource_zh-Hans", _
+            resmgr = New ResourceManager("MineTia.Resource_zh-Hant", _
                     System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf currentculture.Equals("zh-MO") Then
-            resmgr = New ResourceManager("MineTia.Resource_zh-Hans", _
+            resmgr = New ResourceManager("MineTia.Resource_zh-Hant", _
                     System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf currentculture.Equals("zh-HK") Then
-            resmgr = New ResourceManager("MineTia.Resource_zh-Hans", _
+            resmgr = New ResourceManager("MineTia.Resource_zh-Hant", _
                     System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf currentculture.Equals("zh-CN") Then
             resmgr = New ResourceManager("MineTia.Resource_zh-Hans", _
@@ -42,10 +42,10 @@ Public Class MainForm
                 System.Reflection.Assembly.GetExecutingAssembly())
         End If
 
-        REPORTDBCONSTRING = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTDBCONSTRING", "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3REPORTING;Integrated Security=True")
+        REPORTDBCONSTRING = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTDBCONSTRING", "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3REPORTING;Integrated Security=True"), "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3REPORTING;Integrated Security=True")
         ' Setting Value raises ValueChanged. The stored text must parse as an integer from 1 to
         ' 3650, the designer's range, or loading throws. "30" is used when the value is missing.
-        NumericUpDown1.Value = Integer.Parse(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTINGINFORETAIN", "30"))
+        NumericUpDown1.Value = Integer.Parse(If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTINGINFORETAIN", "30"), "30"))
         Dim updater As New DoUpdate With {.Openedby = Me, .dbconstring = REPORTDBCONSTRING}
         updater.Go()
         ' Must be set before Fill, or the adapter uses its built-in connection.

@@ -4,7 +4,7 @@ Public Class Form1
     Public installobj As New dbInstall
     Public closeme As Boolean = False
 
-    Public instloc As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\Archiver.FS")
+    Public instloc As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\Archiver.FS"), "C:\Program Files\Archiver.FS")
 
     Public dbconstring As String = "Data Source=.\SQLEXPRESS;Database=Master;Integrated Security=True;User Instance=False"
     Public reportdbconstring As String = "Data Source=.\SQLEXPRESS;Database=Master;Integrated Security=True;User Instance=False"
@@ -21,13 +21,13 @@ Public Class Form1
         ElseIf cultureinfo.Equals("zh-CHS") = True Then
             resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultureinfo.Equals("zh-TW") = True Then
-            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultureinfo.Equals("zh-ST") = True Then
-            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultureinfo.Equals("zh-MO") = True Then
-            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultureinfo.Equals("zh-HK") = True Then
-            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultureinfo.Equals("zh-CN") = True Then
             resmgr = New System.Resources.ResourceManager("DBInstall.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
         Else

@@ -54,7 +54,7 @@ Public Class dbInstall
             Else
                 'check if we can connect to my normal DBCONSTRING
                 'do not attach a copy if one already exists
-                sConn.ConnectionString = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBv3;Integrated Security=True")
+                sConn.ConnectionString = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBv3;Integrated Security=True"), "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBv3;Integrated Security=True")
                 Try
                     sConn.Open()
                     sConn.Close()
@@ -64,7 +64,7 @@ Public Class dbInstall
                 End Try
 
                 If CanAttach = False Then
-                    Dim instlocation As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "NotInstalled")
+                    Dim instlocation As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "NotInstalled"), "NotInstalled")
                     Progress = 2
                     sConn = New SqlConnection("Data Source=.\SQLEXPRESS;Database=Master;Integrated Security=True;User Instance=False")
                     Dim sCmd As New SqlCommand("EXEC sp_attach_db @dbname = N'AMDBv3', @filename1 = N'" & Replace(instlocation, "'", "''") & "\AMDBv3.mdf', @filename2 = N'" & Replace(instlocation, "'", "''") & "\AMDBv3_log.ldf'", sConn)
@@ -96,10 +96,12 @@ Public Class dbInstall
                     Catch ex As Exception
                     End Try
                     Progress = 6
-                    ' add login to sysadmin server role
+                    ' give the login the job database alone, as its owner
                     Try
                         AdminSID = New SecurityIdentifier("S-1-5-32-545").Translate(GetType(NTAccount)).ToString
-                        sCmd.CommandText = "sp_addsrvrolemember N'" & Replace(AdminSID, "'", "''") & "', N'sysadmin'"
+                        sCmd.CommandText = "EXEC [AMDBv3].sys.sp_grantdbaccess @login; EXEC [AMDBv3].sys.sp_addrolemember N'db_owner', @login"
+                        sCmd.Parameters.Clear()
+                        sCmd.Parameters.AddWithValue("@login", AdminSID)
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
@@ -112,10 +114,12 @@ Public Class dbInstall
                     Catch ex As Exception
                     End Try
                     Progress = 8
-                    ' add login to sysadmin server role
+                    ' give the login the job database alone, as its owner
                     Try
                         AdminSID = New SecurityIdentifier("S-1-5-11").Translate(GetType(NTAccount)).ToString
-                        sCmd.CommandText = "sp_addsrvrolemember N'" & Replace(AdminSID, "'", "''") & "', N'sysadmin'"
+                        sCmd.CommandText = "EXEC [AMDBv3].sys.sp_grantdbaccess @login; EXEC [AMDBv3].sys.sp_addrolemember N'db_owner', @login"
+                        sCmd.Parameters.Clear()
+                        sCmd.Parameters.AddWithValue("@login", AdminSID)
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
@@ -127,7 +131,7 @@ Public Class dbInstall
                 'check if we can connect to my normal REPORTDBCONSTRING
                 'do not attach a copy if one already exists
                 CanAttach = False
-                sConn.ConnectionString = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTDBCONSTRING", "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3REPORTING;Integrated Security=True")
+                sConn.ConnectionString = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "REPORTDBCONSTRING", "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3REPORTING;Integrated Security=True"), "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3REPORTING;Integrated Security=True")
                 Try
                     sConn.Open()
                     sConn.Close()
@@ -136,7 +140,7 @@ Public Class dbInstall
                     CanAttach = False
                 End Try
                 If Not CanAttach Then
-                    Dim instlocation As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "NotInstalled")
+                    Dim instlocation As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "NotInstalled"), "NotInstalled")
                     Progress = 10
                     sConn.ConnectionString = "Data Source=.\SQLEXPRESS;Database=Master;Integrated Security=True;User Instance=False"
                     Dim sCmd As New SqlCommand("EXEC sp_attach_db @dbname = N'AMDBv3REPORTING', @filename1 = N'" & Replace(instlocation, "'", "''") & "\AMDBv3Reporting.mdf', @filename2 = N'" & Replace(instlocation, "'", "''") & "\AMDBv3Reporting_log.ldf'", sConn)

@@ -39,7 +39,7 @@ Public Class ReturnClass
     Public ReturnIfLinkExists As Boolean = False
     Public Sub startjob()
         Try
-            Dim location As String = instloc & "\MigrateUtility.exe.config"
+            Dim location As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS") & "\MigrateUtility.exe.config"
             Dim migratereader As New System.Xml.XmlDocument
             Dim valuenodes As Xml.XmlNodeList
             Dim tmp As String = ""
@@ -73,29 +73,29 @@ Public Class ReturnClass
         End If
 
         Dim langversion As String = Globalization.CultureInfo.CurrentCulture.ToString()
-        ' zh-CHT selects the Traditional resources. The other listed Chinese cultures select the
-        ' Simplified ones, and every other culture falls back to en-GB.
+        ' zh-CHT, zh-TW, zh-ST, zh-MO and zh-HK select the Traditional resources, zh-CHS and zh-CN
+        ' the Simplified ones, and every other culture falls back to en-GB.
         If langversion.Equals("zh-CHT") Then
             resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf langversion.Equals("zh-CHS") Then
             resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf langversion.Equals("zh-TW") Then
-            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf langversion.Equals("zh-ST") Then
-            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf langversion.Equals("zh-MO") Then
-            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf langversion.Equals("zh-HK") Then
-            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf langversion.Equals("zh-CN") Then
             resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
         Else
             resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_en-GB", System.Reflection.Assembly.GetExecutingAssembly())
         End If
 
-        ' If the registry value is missing, the default path given in the call is used. The log
-        ' folder sits under this location.
-        instloc = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS")
+        ' If the registry value or its key is missing, the default path is used. The log folder
+        ' sits under this location.
+        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS")
         ErrorCount = 0
         ReturnedCount = 0
         Dim logname As String = Date.Now.ToString

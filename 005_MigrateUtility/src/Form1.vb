@@ -33,13 +33,13 @@ Public Class Form1
         ElseIf CurrentCulture.Equals("zh-CHS") Then
             resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hans", Assembly.GetExecutingAssembly)
         ElseIf CurrentCulture.Equals("zh-TW") Then
-            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hans", Assembly.GetExecutingAssembly)
+            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hant", Assembly.GetExecutingAssembly)
         ElseIf CurrentCulture.Equals("zh-ST") Then
-            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hans", Assembly.GetExecutingAssembly)
+            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hant", Assembly.GetExecutingAssembly)
         ElseIf CurrentCulture.Equals("zh-MO") Then
-            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hans", Assembly.GetExecutingAssembly)
+            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hant", Assembly.GetExecutingAssembly)
         ElseIf CurrentCulture.Equals("zh-HK") Then
-            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hans", Assembly.GetExecutingAssembly)
+            resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hant", Assembly.GetExecutingAssembly)
         ElseIf CurrentCulture.Equals("zh-CN") Then
             resmgr = New ResourceManager("MigrateUtility.Resource_zh-Hans", Assembly.GetExecutingAssembly)
         Else
@@ -49,7 +49,7 @@ Public Class Form1
         Control.CheckForIllegalCrossThreadCalls = False
         ' The registry value replaces the local default connection string when the key holds a
         ' DBCONSTRING value.
-        Dim DBConString As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", initalData)
+        Dim DBConString As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", initalData), initalData)
         JOBS_SCHEDULEDTableAdapter.Connection.ConnectionString = DBConString
         JOBS_SCHEDULEDTableAdapter.Fill(AMDBv3DataSet.JOBS_SCHEDULED)
 

@@ -58,7 +58,7 @@ Public Class MigrateClass
         Try
             'Set Max Path
             Dim configLocation As String
-            configLocation = instloc & "\MigrateUtility.exe.config"
+            configLocation = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\LansaVik\Archive Manager v3"), "C:\Program Files\LansaVik\Archive Manager v3") & "\MigrateUtility.exe.config"
 
             Dim doc As XmlDocument
             Dim switchNodes As XmlNodeList
@@ -100,29 +100,29 @@ Public Class MigrateClass
 
         'Set resourcemanager to load from culture
         cultures = System.Globalization.CultureInfo.CurrentCulture.ToString
-        ' zh-CHT uses the zh-Hant resources. The other listed Chinese cultures, zh-TW and zh-HK
-        ' included, use zh-Hans. Everything else uses en-GB.
+        ' zh-CHT, zh-TW, zh-ST, zh-MO and zh-HK use the zh-Hant resources, zh-CHS and zh-CN use
+        ' zh-Hans. Everything else uses en-GB.
         If cultures.Equals("zh-CHT") Then
             resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultures.Equals("zh-CHS") Then
             resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultures.Equals("zh-TW") Then
-            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultures.Equals("zh-ST") Then
-            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultures.Equals("zh-MO") Then
-            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultures.Equals("zh-HK") Then
-            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
+            resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hant", System.Reflection.Assembly.GetExecutingAssembly())
         ElseIf cultures.Equals("zh-CN") Then
             resmgr = New Resources.ResourceManager("MigrateUtility.Resource_zh-Hans", System.Reflection.Assembly.GetExecutingAssembly())
         Else
             resmgr = New Resources.ResourceManager("MigrateUtility.Resource_en-GB", System.Reflection.Assembly.GetExecutingAssembly())
         End If
 
-        ' Install location comes from the registry. The default applies when the value is absent;
-        ' a missing key gives Nothing.
-        instloc = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\LansaVik\Archive Manager v3")
+        ' Install location comes from the registry. The default applies when the value or its key
+        ' is absent.
+        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\LansaVik\Archive Manager v3"), "C:\Program Files\LansaVik\Archive Manager v3")
         logfile = instloc & "\Migratelog.html"
         status = resmgr.GetString("String9")
 
@@ -278,9 +278,9 @@ Public Class MigrateClass
 
 
     ''' <summary>
-    ''' Walks up from Dest to the first existing ancestor, then creates downward. Example: with only
-    ''' "E:\new" present, Dest "E:\new\a\b" creates "E:\new\a" then "E:\new\a\b". The first failure
-    ''' logs and returns False; folders already made stay.
+    ''' Walks up from Dest to the first existing ancestor or past the root, then creates downward.
+    ''' Example: with only "E:\new" present, Dest "E:\new\a\b" creates "E:\new\a" then "E:\new\a\b".
+    ''' The first failure logs and returns False; folders already made stay.
     ''' </summary>
     Private Function Create_Folder_StepByStep(ByVal Dest As String)
         Dim retval As Boolean = True
@@ -289,7 +289,7 @@ Public Class MigrateClass
 
 
         active_folder = Dest
-        While Not IOUtilityObj.DirectoryExists(active_folder)
+        While active_folder IsNot Nothing AndAlso Not IOUtilityObj.DirectoryExists(active_folder)
             FolderTree.Add(active_folder)
             active_folder = Path.GetDirectoryName(active_folder)
         End While
@@ -469,7 +469,7 @@ Public Class MigrateClass
                                             Catch ex2 As Exception
                                                 errorcount += 1
                                                 writelog("Error - " & File)
-                                                writelog("Cannot find live shortcut and a test of the live folder root (" & LiveFolderRoot & ") failed: " & ex.Message)
+                                                writelog("Cannot find live shortcut and a test of the live folder root (" & LiveFolderRoot & ") failed: " & ex2.Message)
                                                 If errorcount >= maxerrors Then
                                                     run = False
                                                 End If

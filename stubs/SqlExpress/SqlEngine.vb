@@ -1,6 +1,6 @@
 ' Part of the SQL Server Express stand-in (see Program.vb): runs the statements the programs send on
-' SQLite. The master store (master.db in the data folder) records the attached databases and the
-' logins; an attached database's .mdf is a SQLite file here.
+' SQLite. The master store (master.db in the data folder) records the attached databases, the
+' logins and their database roles; an attached database's .mdf is a SQLite file here.
 Imports System.Globalization
 Imports System.IO
 Imports System.Text.RegularExpressions
@@ -48,6 +48,7 @@ Public Class SqlEngine
         Using master As SqliteConnection = Open(MasterPath)
             Run(master, "CREATE TABLE IF NOT EXISTS databases (name TEXT PRIMARY KEY COLLATE NOCASE, path TEXT NOT NULL)")
             Run(master, "CREATE TABLE IF NOT EXISTS logins (name TEXT PRIMARY KEY COLLATE NOCASE, sysadmin INTEGER NOT NULL DEFAULT 0)")
+            Run(master, "CREATE TABLE IF NOT EXISTS members (db TEXT COLLATE NOCASE, name TEXT COLLATE NOCASE, role TEXT COLLATE NOCASE, PRIMARY KEY (db, name, role))")
         End Using
     End Sub
 
@@ -99,7 +100,7 @@ Public Class SqlEngine
         Dim word As String = Regex.Match(sql, "^\w+").Value.ToUpperInvariant()
         If word = "EXEC" OrElse word = "EXECUTE" Then
             sql = sql.Substring(word.Length).Trim()
-            word = Regex.Match(sql, "^\w+").Value.ToUpperInvariant()
+            word = Regex.Match(sql, "^(\[?\w+\]?\.sys\.)?(\w+)").Groups(2).Value.ToUpperInvariant()
         End If
         Try
             Select Case word
@@ -111,6 +112,7 @@ Public Class SqlEngine
                 Case "SP_ATTACH_DB" : Attach(sql, parameters)
                 Case "CREATE" : CreateLogin(sql)
                 Case "SP_ADDSRVROLEMEMBER" : AddRoleMember(sql)
+                Case "SP_GRANTDBACCESS", "SP_ADDROLEMEMBER" : AddDatabaseMember(sql, parameters)
                 Case Else : Throw New SqlError(156, 15, "Incorrect syntax near '" & word & "'. This stand-in runs only the statements the programs send.")
             End Select
         Catch ex As SqliteException
@@ -255,6 +257,28 @@ Public Class SqlEngine
         Using master As SqliteConnection = Open(MasterPath)
             If Run(master, "UPDATE logins SET sysadmin = 1 WHERE name = @p0", name).Equals(0) Then
                 Throw New SqlError(15007, 16, "'" & name & "' is not a valid login or you do not have permission.")
+            End If
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' [db].sys.sp_grantdbaccess @login gives an existing login a user in the database (role public);
+    ''' [db].sys.sp_addrolemember N'role', @login puts that user in a database role.
+    ''' </summary>
+    Private Sub AddDatabaseMember(sql As String, parameters As Dictionary(Of String, Object))
+        Dim procedure As Match = Regex.Match(sql, "^\[?(\w+)\]?\.sys\.(sp_\w+)\s*(?:" & Quoted & "\s*,\s*)?(@\w+)", RegexOptions.IgnoreCase)
+        If Not procedure.Success Then Throw New SqlError(102, 15, "Incorrect syntax near '" & sql & "'. This stand-in takes [database].sys.procedure and a login parameter.")
+        Dim database As String = procedure.Groups(1).Value
+        Dim name As String = CStr(parameters(procedure.Groups(4).Value))
+        Using master As SqliteConnection = Open(MasterPath)
+            If Run(master, "SELECT name FROM databases WHERE name = @p0", database) Is Nothing Then Throw New SqlError(911, 16, "Database '" & database & "' does not exist.")
+            If procedure.Groups(2).Value.Equals("sp_grantdbaccess", StringComparison.OrdinalIgnoreCase) Then
+                If Run(master, "SELECT name FROM logins WHERE name = @p0", name) Is Nothing Then Throw New SqlError(15007, 16, "'" & name & "' is not a valid login or you do not have permission.")
+                Run(master, "INSERT INTO members (db, name, role) VALUES (@p0, @p1, 'public')", database, name)
+            ElseIf Run(master, "SELECT name FROM members WHERE db = @p0 AND name = @p1", database, name) Is Nothing Then
+                Throw New SqlError(15410, 11, "User or role '" & name & "' does not exist in this database.")
+            Else
+                Run(master, "INSERT OR IGNORE INTO members (db, name, role) VALUES (@p0, @p1, @p2)", database, name, procedure.Groups(3).Value.Replace("''", "'"))
             End If
         End Using
     End Sub
