@@ -21,7 +21,7 @@ Public Class MigrateUtilityTests
         window.TextBox1.Text = newRoot
         Messages()
         window.btn_return.PerformClick()
-        Assert.True(WaitFor(Function() window.returnobj.status = "Complete", 120))
+        Assert.True(WaitFor(Function() window.migrateobj.status = "Complete", 120))
     End Sub
 
     ''' <summary>
@@ -55,7 +55,7 @@ Public Class MigrateUtilityTests
         Dim jobs As String = JobWithArchive(root, 0)
         Using window As Form1 = OpenJobs(jobs)
             Migrate(window, Path.Combine(root, "new"))
-            Assert.IsType(Of IOFunctionsL)(window.returnobj.IOUtilityObj)
+            Assert.IsType(Of IOFunctionsL)(window.migrateobj.IOUtilityObj)
         End Using
         Assert.Equal("a", IO.File.ReadAllText(Path.Combine(root, "new", "fin", "a.txt")))
         Assert.Equal("b", IO.File.ReadAllText(Path.Combine(root, "new", "fin", "sub", "b.txt")))

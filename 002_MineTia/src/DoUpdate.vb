@@ -6,7 +6,7 @@ Public Class DoUpdate
     ''' run.
     ''' </summary>
     Public Function Go() As Object
-        Dim ert As Exception
+        Dim failure As Exception
         Dim sqlConnection1 As New SqlClient.SqlConnection(dbconstring)
         Dim Cmd As New SqlClient.SqlCommand
 
@@ -36,14 +36,14 @@ Public Class DoUpdate
 
             sqlConnection1.Close()
 
-            ert = Nothing
+            failure = Nothing
 
         Catch ex As Exception
-            ert = ex
+            failure = ex
             sqlConnection1.Close()
         End Try
 
-        Return ert
+        Return failure
 
     End Function
 

@@ -72,54 +72,54 @@ Public Class dbInstall
                     sConn.Open()
                     sCmd.ExecuteNonQuery()
                     ' create login for BUILTIN\Administrators
-                    Dim AdminSID As String = ""
+                    Dim GroupAccount As String = ""
                     Try
-                        AdminSID = New SecurityIdentifier("S-1-5-32-544").Translate(GetType(NTAccount)).ToString
-                        sCmd.CommandText = "CREATE LOGIN [" & Replace(AdminSID, "]", "]]") & "] FROM WINDOWS WITH DEFAULT_DATABASE=[master]"
+                        GroupAccount = New SecurityIdentifier("S-1-5-32-544").Translate(GetType(NTAccount)).ToString
+                        sCmd.CommandText = "CREATE LOGIN [" & Replace(GroupAccount, "]", "]]") & "] FROM WINDOWS WITH DEFAULT_DATABASE=[master]"
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
                     Progress = 4
                     ' add login to sysadmin server role
                     Try
-                        AdminSID = New SecurityIdentifier("S-1-5-32-544").Translate(GetType(NTAccount)).ToString
-                        sCmd.CommandText = "sp_addsrvrolemember N'" & Replace(AdminSID, "'", "''") & "', N'sysadmin'"
+                        GroupAccount = New SecurityIdentifier("S-1-5-32-544").Translate(GetType(NTAccount)).ToString
+                        sCmd.CommandText = "sp_addsrvrolemember N'" & Replace(GroupAccount, "'", "''") & "', N'sysadmin'"
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
                     Progress = 5
                     ' create login for BUILTIN\Users
                     Try
-                        AdminSID = New SecurityIdentifier("S-1-5-32-545").Translate(GetType(NTAccount)).ToString
-                        sCmd.CommandText = "CREATE LOGIN [" & Replace(AdminSID, "]", "]]") & "] FROM WINDOWS WITH DEFAULT_DATABASE=[master]"
+                        GroupAccount = New SecurityIdentifier("S-1-5-32-545").Translate(GetType(NTAccount)).ToString
+                        sCmd.CommandText = "CREATE LOGIN [" & Replace(GroupAccount, "]", "]]") & "] FROM WINDOWS WITH DEFAULT_DATABASE=[master]"
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
                     Progress = 6
                     ' give the login the job database alone, as its owner
                     Try
-                        AdminSID = New SecurityIdentifier("S-1-5-32-545").Translate(GetType(NTAccount)).ToString
+                        GroupAccount = New SecurityIdentifier("S-1-5-32-545").Translate(GetType(NTAccount)).ToString
                         sCmd.CommandText = "EXEC [AMDBv3].sys.sp_grantdbaccess @login; EXEC [AMDBv3].sys.sp_addrolemember N'db_owner', @login"
                         sCmd.Parameters.Clear()
-                        sCmd.Parameters.AddWithValue("@login", AdminSID)
+                        sCmd.Parameters.AddWithValue("@login", GroupAccount)
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
                     Progress = 7
                     ' create login for NT AUTHORITY\Authenticated Users
                     Try
-                        AdminSID = New SecurityIdentifier("S-1-5-11").Translate(GetType(NTAccount)).ToString
-                        sCmd.CommandText = "CREATE LOGIN [" & Replace(AdminSID, "]", "]]") & "] FROM WINDOWS WITH DEFAULT_DATABASE=[master]"
+                        GroupAccount = New SecurityIdentifier("S-1-5-11").Translate(GetType(NTAccount)).ToString
+                        sCmd.CommandText = "CREATE LOGIN [" & Replace(GroupAccount, "]", "]]") & "] FROM WINDOWS WITH DEFAULT_DATABASE=[master]"
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try
                     Progress = 8
                     ' give the login the job database alone, as its owner
                     Try
-                        AdminSID = New SecurityIdentifier("S-1-5-11").Translate(GetType(NTAccount)).ToString
+                        GroupAccount = New SecurityIdentifier("S-1-5-11").Translate(GetType(NTAccount)).ToString
                         sCmd.CommandText = "EXEC [AMDBv3].sys.sp_grantdbaccess @login; EXEC [AMDBv3].sys.sp_addrolemember N'db_owner', @login"
                         sCmd.Parameters.Clear()
-                        sCmd.Parameters.AddWithValue("@login", AdminSID)
+                        sCmd.Parameters.AddWithValue("@login", GroupAccount)
                         sCmd.ExecuteNonQuery()
                     Catch ex As Exception
                     End Try

@@ -14,8 +14,8 @@ Public Class Form1
     Private jobs As New DataTable
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Const initalData As String = "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3;Integrated Security=True"
-        Dim DBConString As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", initalData), initalData)
+        Const DefaultDBConString As String = "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3;Integrated Security=True"
+        Dim DBConString As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", DefaultDBConString), DefaultDBConString)
         Dim adapter As New SqlClient.SqlDataAdapter("SELECT * FROM JOBS_SCHEDULED", DBConString)
         adapter.Fill(jobs)
         jobs.PrimaryKey = New DataColumn() {jobs.Columns("Job_Name")}

@@ -16,7 +16,7 @@ Public Class Form1
     ''' Shared by the UI and the worker thread; Timer1_Tick reads status and currentitem from it
     ''' once a second.
     ''' </summary>
-    Public returnobj As New MigrateClass
+    Public migrateobj As New MigrateClass
     Private resmgr As ResourceManager
 
     ''' <summary>
@@ -24,7 +24,7 @@ Public Class Form1
     ''' </summary>
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Const initalData As String = "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3;Integrated Security=True"
+        Const DefaultDBConString As String = "Data Source=.\SQLEXPRESS;Initial Catalog=AMDBV3;Integrated Security=True"
         Dim CurrentCulture As String = CultureInfo.CurrentCulture.ToString
 
         ' Any culture not listed here falls back to the en-GB resources.
@@ -49,7 +49,7 @@ Public Class Form1
         Control.CheckForIllegalCrossThreadCalls = False
         ' The registry value replaces the local default connection string when the key holds a
         ' DBCONSTRING value.
-        Dim DBConString As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", initalData), initalData)
+        Dim DBConString As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "DBCONSTRING", DefaultDBConString), DefaultDBConString)
         JOBS_SCHEDULEDTableAdapter.Connection.ConnectionString = DBConString
         JOBS_SCHEDULEDTableAdapter.Fill(AMDBv3DataSet.JOBS_SCHEDULED)
 
@@ -111,10 +111,10 @@ Public Class Form1
     ''' </summary>
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
 
-        lbl_status.Text = returnobj.status
-        lbl_currentitem.Text = returnobj.currentitem
+        lbl_status.Text = migrateobj.status
+        lbl_currentitem.Text = migrateobj.currentitem
 
-        If returnobj.status = "Running" Then
+        If migrateobj.status = "Running" Then
             btn_browse.Enabled = False
             btn_close.Enabled = False
             btn_return.Enabled = False
@@ -132,7 +132,7 @@ Public Class Form1
         If Not TextBox1.Text.Equals("") Then
 
             ' Prevents a second job from starting while one is still running.
-            If returnobj.status = "Running" Then
+            If migrateobj.status = "Running" Then
                 Exit Sub
             End If
 
@@ -163,32 +163,32 @@ Public Class Form1
                             If selectedJob IsNot Nothing Then
                                 ' Splitting "A;B" gives {"A","B"}, and a trailing ";" adds an
                                 ' empty last entry.
-                                returnobj.archivefolders = selectedJob.Item("Job_Destinations").ToString.Split(";"c)
+                                migrateobj.archivefolders = selectedJob.Item("Job_Destinations").ToString.Split(";"c)
 
-                                returnobj.livefolders = selectedJob.Item("Job_Sources").ToString.Split(";"c)
+                                migrateobj.livefolders = selectedJob.Item("Job_Sources").ToString.Split(";"c)
 
-                                returnobj.newarchiveroot = TextBox1.Text
+                                migrateobj.newarchiveroot = TextBox1.Text
 
-                                returnobj.oldarchiveroot = selectedJob.Item("Job_ArchiveLocation")
+                                migrateobj.oldarchiveroot = selectedJob.Item("Job_ArchiveLocation")
 
-                                returnobj.migratetype = selectedJob.Item("Control_Job_Type")
+                                migrateobj.migratetype = selectedJob.Item("Control_Job_Type")
 
-                                returnobj.archivetext = selectedJob.Item("Control_Archivetext")
+                                migrateobj.archivetext = selectedJob.Item("Control_Archivetext")
 
-                                returnobj.migratetype = selectedJob.Item("Control_MigrateType")
+                                migrateobj.migratetype = selectedJob.Item("Control_MigrateType")
 
-                                returnobj.jobname = ListBox1.SelectedItem
+                                migrateobj.jobname = ListBox1.SelectedItem
 
-                                returnobj.maxerrors = Convert.ToInt32(NumericUpDown1.Value)
+                                migrateobj.maxerrors = Convert.ToInt32(NumericUpDown1.Value)
 
-                                returnobj.openedby = Me
+                                migrateobj.openedby = Me
 
                                 ' The job runs off the UI thread, so the form keeps painting and
                                 ' the timer keeps ticking.
-                                Dim areaThreadUpdateClass As New Thread(AddressOf returnobj.startjob) With {
+                                Dim migrateThread As New Thread(AddressOf migrateobj.startjob) With {
                                     .Priority = ThreadPriority.BelowNormal
                                 }
-                                areaThreadUpdateClass.Start()
+                                migrateThread.Start()
 
                                 ' These stay disabled only while status reads "Running", because
                                 ' the next tick resets them from status.
@@ -199,30 +199,30 @@ Public Class Form1
                     Else
                         Dim selectedJob As DataRow = AMDBv3DataSet.JOBS_SCHEDULED.Rows.Find(ListBox1.SelectedItem)
                         If selectedJob IsNot Nothing Then
-                            returnobj.archivefolders = selectedJob.Item("Job_Destinations").ToString.Split(";"c)
+                            migrateobj.archivefolders = selectedJob.Item("Job_Destinations").ToString.Split(";"c)
 
-                            returnobj.livefolders = selectedJob.Item("Job_Sources").ToString.Split(";"c)
+                            migrateobj.livefolders = selectedJob.Item("Job_Sources").ToString.Split(";"c)
 
-                            returnobj.newarchiveroot = TextBox1.Text
+                            migrateobj.newarchiveroot = TextBox1.Text
 
-                            returnobj.oldarchiveroot = selectedJob.Item("Job_ArchiveLocation")
+                            migrateobj.oldarchiveroot = selectedJob.Item("Job_ArchiveLocation")
 
-                            returnobj.migratetype = selectedJob.Item("Control_Job_Type")
+                            migrateobj.migratetype = selectedJob.Item("Control_Job_Type")
 
-                            returnobj.archivetext = selectedJob.Item("Control_Archivetext")
+                            migrateobj.archivetext = selectedJob.Item("Control_Archivetext")
 
-                            returnobj.migratetype = selectedJob.Item("Control_MigrateType")
+                            migrateobj.migratetype = selectedJob.Item("Control_MigrateType")
 
-                            returnobj.jobname = ListBox1.SelectedItem
+                            migrateobj.jobname = ListBox1.SelectedItem
 
-                            returnobj.maxerrors = Convert.ToInt32(NumericUpDown1.Value)
+                            migrateobj.maxerrors = Convert.ToInt32(NumericUpDown1.Value)
 
-                            returnobj.openedby = Me
+                            migrateobj.openedby = Me
 
-                            Dim areaThreadUpdateClass As New Thread(AddressOf returnobj.startjob) With {
+                            Dim migrateThread As New Thread(AddressOf migrateobj.startjob) With {
                                 .Priority = ThreadPriority.BelowNormal
                             }
-                            areaThreadUpdateClass.Start()
+                            migrateThread.Start()
 
                             btn_close.Enabled = False
                             btn_return.Enabled = False

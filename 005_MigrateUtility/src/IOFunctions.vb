@@ -89,14 +89,12 @@ Public Class IOFunctions
         File.SetCreationTime(target, CreationTime)
     End Sub
 
-    Overridable Sub SetFileLastWriteTime(ByVal target As String, ByVal CreationTime As Date)
-        ' The value passed as CreationTime is written as the last-write time.
-        File.SetLastWriteTime(target, CreationTime)
+    Overridable Sub SetFileLastWriteTime(ByVal target As String, ByVal LastWriteTime As Date)
+        File.SetLastWriteTime(target, LastWriteTime)
     End Sub
 
-    Overridable Sub SetFileLastAccessTime(ByVal target As String, ByVal CreationTime As Date)
-        ' The value passed as CreationTime is written as the last-access time.
-        File.SetLastAccessTime(target, CreationTime)
+    Overridable Sub SetFileLastAccessTime(ByVal target As String, ByVal LastAccessTime As Date)
+        File.SetLastAccessTime(target, LastAccessTime)
     End Sub
 
 End Class
