@@ -99,7 +99,6 @@ Public Class ReturnClass
         ErrorCount = 0
         ReturnedCount = 0
         Dim logname As String = Date.Now.ToString
-        logname = Date.Now.ToString
         ' Date.Now.ToString follows the current culture. ':' and '/' are replaced because Windows
         ' does not allow them in file names.
         logname = logname.Replace(":", "-")
@@ -210,7 +209,6 @@ Public Class ReturnClass
     ''' </summary>
     Private Sub new_folder(ByVal archivefolder As String, ByVal livefolder As String)
         Dim archivefilesaccess As Boolean = False
-        Dim archivedirs() As String
         Dim archivefiles() As String
         Dim fileinfo As IO.FileInfo
         Dim destfileinfo As IO.FileInfo, destfileinfo2 As IO.FileInfo
@@ -231,7 +229,7 @@ Public Class ReturnClass
                 ' "D:\Arc\Pro\x" but not "D:\Arc\Project".
                 filestring1 = archivefolder & "\"
                 filestring2 = filterfolder & "\"
-                stringfound = filestring1.ToString.ToLower.IndexOf(filestring2.ToLower.ToLower)
+                stringfound = filestring1.ToLower.IndexOf(filestring2.ToLower)
                 If stringfound.Equals(0) Then
                     filterapply = True
                 End If

@@ -115,11 +115,9 @@ Public Class IOFunctionsL : Inherits IOFunctions
     Public Overrides Function GetFileInfo(Target As String) As FileInfo
         If (Target.IndexOf("\\" & "?" & "\UNC\").Equals(-1)) Then Target = (Target.Replace("\\", "\\" & "?" & "\UNC\"))
 
-        Dim Info As FileInfo
         ' Unlike GetFiles and GetDirectories, this does not remove the prefix; the returned object
         ' is built on the rewritten path.
-        Info = New FileInfo(Target)
-        Return Info
+        Return New FileInfo(Target)
     End Function
 
     ''' <summary>
@@ -130,9 +128,7 @@ Public Class IOFunctionsL : Inherits IOFunctions
     Public Overrides Function GetDirectoryInfo(Target As String) As DirectoryInfo
         If (Target.IndexOf("\\" & "?" & "\UNC\").Equals(-1)) Then Target = (Target.Replace("\\", "\\" & "?" & "\UNC\"))
 
-        Dim Info As DirectoryInfo
-        Info = New DirectoryInfo(Target)
-        Return Info
+        Return New DirectoryInfo(Target)
     End Function
 
     ''' <summary>
@@ -254,23 +250,22 @@ Public Class IOFunctionsL : Inherits IOFunctions
     ''' Sets the date and time that the specified file was last written to.
     ''' </summary>
     ''' <param name="target"></param>
-    ''' <param name="CreationTime"></param>
-    Public Overrides Sub SetFileLastWriteTime(target As String, ByVal CreationTime As DateTime)
+    ''' <param name="LastWriteTime"></param>
+    Public Overrides Sub SetFileLastWriteTime(target As String, ByVal LastWriteTime As DateTime)
         If (target.IndexOf("\\" & "?" & "\UNC\").Equals(-1)) Then target = (target.Replace("\\", "\\" & "?" & "\UNC\"))
-        ' The CreationTime argument is the last write time set here, and it is also taken as local
-        ' time.
-        System.IO.File.SetLastWriteTime(target, CreationTime)
+        ' LastWriteTime is taken as local time.
+        System.IO.File.SetLastWriteTime(target, LastWriteTime)
     End Sub
 
     ''' <summary>
     ''' Sets the date and time that the specified file was last accessed.
     ''' </summary>
     ''' <param name="target"></param>
-    ''' <param name="CreationTime"></param>
-    Public Overrides Sub SetFileLastAccessTime(target As String, ByVal CreationTime As DateTime)
+    ''' <param name="LastAccessTime"></param>
+    Public Overrides Sub SetFileLastAccessTime(target As String, ByVal LastAccessTime As DateTime)
         If (target.IndexOf("\\" & "?" & "\UNC\").Equals(-1)) Then target = (target.Replace("\\", "\\" & "?" & "\UNC\"))
-        ' The CreationTime argument is the last access time set here, taken as local time.
-        System.IO.File.SetLastAccessTime(target, CreationTime)
+        ' LastAccessTime is taken as local time.
+        System.IO.File.SetLastAccessTime(target, LastAccessTime)
     End Sub
 
 End Class
