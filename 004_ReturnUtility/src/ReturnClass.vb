@@ -38,8 +38,11 @@ Public Class ReturnClass
     ''' </summary>
     Public ReturnIfLinkExists As Boolean = False
     Public Sub startjob()
+        ' If the registry value or its key is missing, the default path is used. The log folder
+        ' sits under this location, and so does the config read next.
+        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS")
         Try
-            Dim location As String = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS") & "\MigrateUtility.exe.config"
+            Dim location As String = instloc & "\MigrateUtility.exe.config"
             Dim migratereader As New System.Xml.XmlDocument
             Dim valuenodes As Xml.XmlNodeList
             Dim tmp As String = ""
@@ -93,9 +96,6 @@ Public Class ReturnClass
             resmgr = New System.Resources.ResourceManager("ReturnUtility.Resource_en-GB", System.Reflection.Assembly.GetExecutingAssembly())
         End If
 
-        ' If the registry value or its key is missing, the default path is used. The log folder
-        ' sits under this location.
-        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\ArchiverFS"), "C:\Program Files\ArchiverFS")
         ErrorCount = 0
         ReturnedCount = 0
         Dim logname As String = Date.Now.ToString

@@ -55,10 +55,13 @@ Public Class MigrateClass
 
     Public Sub startjob()
         Dim cultures As String
+        ' Install location comes from the registry. The default applies when the value or its key
+        ' is absent.
+        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\LansaVik\Archive Manager v3"), "C:\Program Files\LansaVik\Archive Manager v3")
         Try
             'Set Max Path
             Dim configLocation As String
-            configLocation = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\LansaVik\Archive Manager v3"), "C:\Program Files\LansaVik\Archive Manager v3") & "\MigrateUtility.exe.config"
+            configLocation = instloc & "\MigrateUtility.exe.config"
 
             Dim doc As XmlDocument
             Dim switchNodes As XmlNodeList
@@ -120,9 +123,6 @@ Public Class MigrateClass
             resmgr = New Resources.ResourceManager("MigrateUtility.Resource_en-GB", System.Reflection.Assembly.GetExecutingAssembly())
         End If
 
-        ' Install location comes from the registry. The default applies when the value or its key
-        ' is absent.
-        instloc = If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\LansaVik\AMV3", "INSTLOC", "C:\Program Files\LansaVik\Archive Manager v3"), "C:\Program Files\LansaVik\Archive Manager v3")
         logfile = instloc & "\Migratelog.html"
         status = resmgr.GetString("String9")
 
